@@ -59,6 +59,7 @@ Public Class LineWrapping
         Set(value As LineWrappingMode)
             _mode = value
             Owner.WordWrap = (value = LineWrappingMode.Word)
+            Owner.ScrollBars = If(value = LineWrappingMode.Word, ScrollBars.Vertical, ScrollBars.Both)
         End Set
     End Property
 End Class
