@@ -499,7 +499,7 @@ Public Class Form1
         ReadOut &= vbTab & vbTab & "</Lexer>" & vbCrLf
         ReadOut &= vbTab & vbTab & "<Styles>" & vbCrLf
         ReadOut &= vbTab & vbTab & vbTab & "<Style Name=" & QStr("DEFAULT") & " FontName=" & QStr(FnameDefault) & " FontSize=" & QStr("10") & " />" & vbCrLf
-        ReadOut &= vbTab & vbTab & vbTab & "<Style Name=" & QStr("DOCUMMENT_DEFAULT") & " FontName=" & QStr(FnameDefault) & " FontSize=" & QStr("10") & " />" & vbCrLf
+        ReadOut &= vbTab & vbTab & vbTab & "<Style Name=" & QStr("DOCUMENT_DEFAULT") & " FontName=" & QStr(FnameDefault) & " FontSize=" & QStr("10") & " />" & vbCrLf
         ReadOut &= vbTab & vbTab & "</Styles>" & vbCrLf
         ReadOut &= "</Language>" & vbCrLf
         ReadOut &= "</ScintillaNET>"
@@ -588,7 +588,7 @@ Public Class Form1
                 If InStr(StyleStr, ".") = 0 Then
                     ' Command1 collects the names already written, so the first lexer in sorted
                     ' order that uses a style name supplies its line.
-                    If InStr(Command1, StyleStr) = 0 Then           ' is it not in our already found style names.
+                    If InStr(Command1 & ", ", ", " & StyleStr & ", ") = 0 Then   ' is it not in our already found style names (whole names only).
                         Command1 &= ", " & StyleStr
                         My.Computer.FileSystem.WriteAllText(FileName, vbTab & vbTab & vbTab & CreatStyleLine(i) & vbCrLf, True, System.Text.Encoding.UTF8)
                     Else
