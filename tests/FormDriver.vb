@@ -1,5 +1,4 @@
 ' Drives the real Form1 in this process, and the built program as a process on the X display.
-Imports System.Diagnostics
 Imports System.Reflection
 
 ' Form1 takes the current folder as WorkDir, and that is one for the whole process.
