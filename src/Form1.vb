@@ -489,7 +489,7 @@ Public Class Form1
         ReadOut &= "<!-- For this to work the language and lexer names must be specified -->" & vbCrLf
         ReadOut &= "<ScintillaNET>" & vbCrLf
         ReadOut &= vbTab & "<Language Name=" & QStr("Test") & " >" & vbCrLf
-        ReadOut &= vbTab & vbTab & "<Lexer LexerName=" & QStr(Choice) & " LineCommentPrefix=" & QStr(" /") & " StreamCommentPrefix=" & QStr("/* ") & " StreamCommentSuffix=" & QStr("/* ") & " >" & vbCrLf
+        ReadOut &= vbTab & vbTab & "<Lexer LexerName=" & QStr(Choice) & " LineCommentPrefix=" & QStr(" /") & " StreamCommentPrefix=" & QStr("/* ") & " StreamCommentSuffix=" & QStr(" */") & " >" & vbCrLf
         For i = 0 To 6      ' Fill in 7 keyword tags
             ReadOut &= vbTab & vbTab & vbTab & "<Keywords List=" & QStr(i.ToString()) & " >" & vbCrLf
             ReadOut &= vbTab & vbTab & vbTab & vbTab & "list" & i.ToString() & vbCrLf
