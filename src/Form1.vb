@@ -142,8 +142,8 @@ Public Class Form1
     End Sub
 
     Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles Button8.Click
-        Dim SQliteFN, SQliteFile, OneLine As String
-        Dim i, LexerNumb, StyleCount As Integer
+        Dim SQliteFN, SQliteFile As String
+        Dim i, StyleCount As Integer
         Dim LexerName, Columns, StyleNameMemo As String
 
         ' Dir with "*.*" lists files only, so an XML subfolder holding no files is treated as
@@ -277,7 +277,6 @@ Public Class Form1
         SetColHeader("Visible", 80)
         SetColHeader("Eol Filled", 100)
         For i = 0 To StyleCount - 1
-            StyleNo = Val(Scintilla1.Lexing.StyleNameMap.Values(i).ToString())
             StyleNo = Val(Scintilla1.Lexing.StyleNameMap.Values(i).ToString())
             Columns = {Scintilla1.Styles(StyleNo).ToString(),
                        Scintilla1.Lexing.StyleNameMap.Keys(i).ToString(),
@@ -468,7 +467,6 @@ Public Class Form1
     Function WriteTestXLM() As String
         Dim i As Integer
         Dim FileName, Choice, ReadOut As String
-        Dim KeywordsColor As String()
         ' ------------------------------------------------------------------------------------------------------------------
         '  Create a test Language File what will read in keywords into different lists
         '  Since the lists come from the internal lexer they may referance the LexerName 
@@ -477,12 +475,10 @@ Public Class Form1
         ' ------------------------------------------------------------------------------------------------------------------
         If InStr(ComboBox1.Text, "xml:", CompareMethod.Text) = 1 Then Return ""
         '-- Create a test language --------
-        i = 0
         FileName = WorkDir & "XML\"
         If Dir(FileName & "*.*") = "" Then FileName = WorkDir ' Checking for an XML sub-directory
         FileName = FileName & "test.xml"
         Choice = ComboBox1.Text
-        ReadOut = ""
         ReadOut = "<?xml version=" & QStr("1.0") & " encoding=" & QStr("utf-8") & " ?>" & vbCrLf
         ReadOut &= "<!-- This is a minimal language configuration file for ScintillaNET -->" & vbCrLf
         ReadOut &= "<!-- It is intended to be used to determine the styles used for each keyword list -->" & vbCrLf
@@ -521,7 +517,6 @@ Public Class Form1
         FileName = WorkDir & "XML\"
         If Dir(FileName & "*.*") = "" Then FileName = WorkDir ' Checking for an XML sub-directory
         FileName = FileName & "Languages-All.xml"
-        XLMFile = ""
         XLMFile = "<?xml version=" & QStr("1.0") & " encoding=" & QStr("utf-8") & " ?>" & vbCrLf
         XLMFile &= "<!-- This is a minimal language configuration file for ScintillaNET -->" & vbCrLf
         XLMFile &= "<!-- It is actually more of a list thatn a configuration file. -->" & vbCrLf
@@ -548,17 +543,13 @@ Public Class Form1
 
     Private Sub WriteAllStyles()
         Dim i, StyleCount As Integer
-        Dim Command1, Command2, Command3, Command4 As String
+        Dim Command1 As String
         Dim FileName, StyleStr As String
         '===== For ALL of the Languages and lexers eget this data =========================================================
         Dim NameList As String()
         Dim LanguageName, XLMFile As String
 
-        StyleCount = 0                              ' Outside the loop used for count
         Command1 = "start_h1"                       ' Command 1 collects the style names already found
-        Command2 = "start_h2"
-        Command3 = "start_h3"
-        Command4 = "start_h4"
 
 
         '-- Create the default styles file --------
@@ -714,8 +705,6 @@ Public Class Form1
     End Sub
 
     Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click
-        Dim LexerName As String = ""
-        Dim Keystr As String = ""
         Dim Ckey As KeyValuePair(Of String, Integer)
         Dim StyleNo As Integer = 0
         ' Static locals keep the cycle position, the saved font and color, and the style arrays
