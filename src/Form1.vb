@@ -181,7 +181,7 @@ Public Class Form1
             ' Keys(i) here and Values(i) inside CreatStyleLine are read by the same position, so
             ' the name and style number on one line come from one map entry only while both
             ' enumerations keep the same order.
-            Columns = Scintilla1.Lexing.StyleNameMap.Keys(i).ToString()
+            Columns = Scintilla1.Lexing.StyleNameMap.Keys(i)
             If InStr(Columns, ".") = 0 Then                 ' if "." found then it is a sub-lexer.
                 ' Columns is cleared and passed ByRef as TabStr, and CreatStyleLine fills it with
                 ' the tab-separated row for the clipboard table.
@@ -277,10 +277,10 @@ Public Class Form1
         SetColHeader("Visible", 80)
         SetColHeader("Eol Filled", 100)
         For i = 0 To StyleCount - 1
-            StyleNo = Val(Scintilla1.Lexing.StyleNameMap.Values(i).ToString())
+            StyleNo = Scintilla1.Lexing.StyleNameMap.Values(i)
             Columns = {Scintilla1.Styles(StyleNo).ToString(),
-                       Scintilla1.Lexing.StyleNameMap.Keys(i).ToString(),
-                       "(ABC123abc}", Scintilla1.Styles(StyleNo).FontName.ToString(),
+                       Scintilla1.Lexing.StyleNameMap.Keys(i),
+                       "(ABC123abc}", Scintilla1.Styles(StyleNo).FontName,
                        Scintilla1.Styles(StyleNo).CharacterSet.ToString(),
                        Scintilla1.Styles(StyleNo).Size.ToString(),
                        Scintilla1.Styles(StyleNo).Bold.ToString(),
@@ -575,7 +575,7 @@ Public Class Form1
             Scintilla1.ConfigurationManager.Language = LanguageName
             StyleCount = Scintilla1.Lexing.StyleNameMap.Count
             For i = 0 To StyleCount - 1
-                StyleStr = Scintilla1.Lexing.StyleNameMap.Keys(i).ToString()
+                StyleStr = Scintilla1.Lexing.StyleNameMap.Keys(i)
                 If InStr(StyleStr, ".") = 0 Then
                     ' Command1 collects the names already written, so the first lexer in sorted
                     ' order that uses a style name supplies its line.
@@ -617,10 +617,10 @@ Public Class Form1
         '          on this PC.    
         ' ---------------------------------------------------------------------------
 
-        Dim StyleNo As Integer = Val(Scintilla1.Lexing.StyleNameMap.Values(J).ToString())
+        Dim StyleNo As Integer = Scintilla1.Lexing.StyleNameMap.Values(J)
         Dim StyleName, EFilled As String
         Dim BoldStr, ItalicStr, UnderLineStr, CaseStr, VisibleStr As String
-        StyleName = Scintilla1.Lexing.StyleNameMap.Keys(J).ToString()
+        StyleName = Scintilla1.Lexing.StyleNameMap.Keys(J)
 
         BoldStr = Scintilla1.Styles(StyleNo).Bold.ToString()
         ItalicStr = Scintilla1.Styles(StyleNo).Italic.ToString()
