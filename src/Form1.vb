@@ -97,17 +97,17 @@ Public Class Form1
         System.Array.Sort(LanguageArray)
         For Each LanguageName In LanguageArray
             ComboBox1.Items.Add(LanguageName)
-            AddLamguageXML(LanguageName)
+            AddLanguageXML(LanguageName)
         Next
 
-        AddLamguageXML("arduino")
-        AddLamguageXML("js")
-        AddLamguageXML("mssql")
-        AddLamguageXML("pgsql")
-        AddLamguageXML("vbscript")
-        AddLamguageXML("xml")
+        AddLanguageXML("arduino")
+        AddLanguageXML("js")
+        AddLanguageXML("mssql")
+        AddLanguageXML("pgsql")
+        AddLanguageXML("vbscript")
+        AddLanguageXML("xml")
         ' The extra names and the -Lang: name appear only if a matching XML file exists.
-        AddLamguageXML(NewLangName)
+        AddLanguageXML(NewLangName)
 
         '-- Select the first language in the list -----
         ComboBox1.SelectedIndex = 0
@@ -124,7 +124,7 @@ Public Class Form1
         Scintilla1.Margins(0).Width = 30
     End Sub
 
-    Sub AddLamguageXML(ByVal Lang As String)
+    Sub AddLanguageXML(ByVal Lang As String)
         ' Files in the XML subfolder are labelled "XML: " and those in WorkDir "xml: ". A language
         ' found in both places gets two entries, and SetLanguage tells them apart by this case.
         Dim FileName As String = WorkDir & "XML\" & Lang & ".xml"
@@ -136,7 +136,7 @@ Public Class Form1
     ''' <summary>
     ''' Shows the language, the lexer name and the native lexer number the editor reports.
     ''' </summary>
-    Sub UpdateLaguage()
+    Sub UpdateLanguage()
         LabelLanguage.Text = "Language: " & Scintilla1.ConfigurationManager.Language
         LabelLexer.Text = "Lexer: " & Scintilla1.Lexing.LexerName & " (" & Scintilla1.NativeInterface.GetLexer().ToString() & ")"
     End Sub
@@ -172,21 +172,21 @@ Public Class Form1
         ' between leaves the file without its closing tags.
         My.Computer.FileSystem.WriteAllText(SQliteFN, SQliteFile, False, System.Text.Encoding.UTF8)
         ' This is the tab-separated header for the clipboard copy. Its columns follow the order of
-        ' the TabStr row built in CreatStyleLine.
+        ' the TabStr row built in CreateStyleLine.
         StyleNameMemo = LexerName & vbCrLf & "Style No" & vbTab & "Style Name" & vbTab & "Note" & vbTab & "Sample" & vbTab & "BackGround" & vbTab _
               & "ForeGround" & vbTab & "Bold" & vbTab & "Italic" & vbTab & "UnderLine" & vbTab & "Eol Fill" & vbCrLf
         '-- Main Loop -----------------------------------------------------------
         StyleCount = Scintilla1.Lexing.StyleNameMap.Count
         For i = 0 To StyleCount - 1
-            ' Keys(i) here and Values(i) inside CreatStyleLine are read by the same position, so
+            ' Keys(i) here and Values(i) inside CreateStyleLine are read by the same position, so
             ' the name and style number on one line come from one map entry only while both
             ' enumerations keep the same order.
             Columns = Scintilla1.Lexing.StyleNameMap.Keys(i)
             If InStr(Columns, ".") = 0 Then                 ' if "." found then it is a sub-lexer.
-                ' Columns is cleared and passed ByRef as TabStr, and CreatStyleLine fills it with
+                ' Columns is cleared and passed ByRef as TabStr, and CreateStyleLine fills it with
                 ' the tab-separated row for the clipboard table.
                 Columns = ""
-                My.Computer.FileSystem.WriteAllText(SQliteFN, vbTab & vbTab & vbTab & CreatStyleLine(i, Columns) & vbCrLf, True, System.Text.Encoding.UTF8)
+                My.Computer.FileSystem.WriteAllText(SQliteFN, vbTab & vbTab & vbTab & CreateStyleLine(i, Columns) & vbCrLf, True, System.Text.Encoding.UTF8)
                 StyleNameMemo &= Columns & vbCrLf
             End If
         Next i
@@ -385,7 +385,7 @@ Public Class Form1
         ChoiceStr = ComboBox1.Text
         If InStr(ChoiceStr, "xml:", CompareMethod.Text) = 1 Then
             ' ChoicePre keeps the case of the prefix: "XML" picks the XML subfolder and "xml"
-            ' picks WorkDir, matching how AddLamguageXML labels the entries.
+            ' picks WorkDir, matching how AddLanguageXML labels the entries.
             ChoicePre = Trim(Mid(ChoiceStr, 1, 3))
             ' Position 5 is just after "xml:", and Trim removes the space that follows.
             ChoiceStr = Trim(Mid(ChoiceStr, 5))
@@ -428,11 +428,11 @@ Public Class Form1
         TextBox1.Text = ""
         Label1.Text = ""
         LabelStyles.Visible = False
-        UpdateLaguage()
+        UpdateLanguage()
     End Sub
 
     Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles Button5.Click
-        Dim FileName As String = WriteTestXLM()
+        Dim FileName As String = WriteTestXML()
         If FileName = "" Then
             MsgBox("This function only supports Scintilla internal Lexers.")
             Exit Sub
@@ -456,7 +456,7 @@ Public Class Form1
         MsgBox("test.XML file loaded")
         TextBox1.Text = ""
         Label1.Text = ""
-        UpdateLaguage()
+        UpdateLanguage()
 
     End Sub
     ''' <summary>
@@ -464,7 +464,7 @@ Public Class Form1
     ''' holding the single word "list0" to "list6", so each list's style shows on the lines Button5
     ''' adds.
     ''' </summary>
-    Function WriteTestXLM() As String
+    Function WriteTestXML() As String
         Dim i As Integer
         Dim FileName, Choice, ReadOut As String
         ' ------------------------------------------------------------------------------------------------------------------
@@ -506,7 +506,7 @@ Public Class Form1
 
     Private Sub Button7_Click(sender As System.Object, e As System.EventArgs) Handles Button7.Click
         Dim NameList As String()
-        Dim LanguageName, FileName, XLMFile As String
+        Dim LanguageName, FileName, XMLFile As String
 
         ' ------------------------------------------------------------------------------------------------------------------
         '  ALL languages go into a single XML file with minimal information.
@@ -517,21 +517,21 @@ Public Class Form1
         FileName = WorkDir & "XML\"
         If Dir(FileName & "*.*") = "" Then FileName = WorkDir ' Checking for an XML sub-directory
         FileName = FileName & "Languages-All.xml"
-        XLMFile = "<?xml version=" & QStr("1.0") & " encoding=" & QStr("utf-8") & " ?>" & vbCrLf
-        XLMFile &= "<!-- This is a minimal language configuration file for ScintillaNET -->" & vbCrLf
-        XLMFile &= "<!-- It is actually more of a list thatn a configuration file. -->" & vbCrLf
-        XLMFile &= "<!-- ScintillaNet Sandbox by: Pat Author, www.author.example -->" & vbCrLf
-        XLMFile &= "<ScintillaNET>" & vbCrLf
+        XMLFile = "<?xml version=" & QStr("1.0") & " encoding=" & QStr("utf-8") & " ?>" & vbCrLf
+        XMLFile &= "<!-- This is a minimal language configuration file for ScintillaNET -->" & vbCrLf
+        XMLFile &= "<!-- It is actually more of a list thatn a configuration file. -->" & vbCrLf
+        XMLFile &= "<!-- ScintillaNet Sandbox by: Pat Author, www.author.example -->" & vbCrLf
+        XMLFile &= "<ScintillaNET>" & vbCrLf
         '-- Get scintilla's list of lexers ------------------ 
         NameList = System.Enum.GetNames(GetType(Lexer))
         System.Array.Sort(NameList)
         For Each LanguageName In NameList
-            XLMFile &= vbTab & "<Language Name=" & QStr(LanguageName) & " >" & vbCrLf
-            XLMFile &= vbTab & vbTab & "<Lexer LexerName=" & QStr(LanguageName) & "/>" & vbCrLf
-            XLMFile &= vbTab & "</Language>" & vbCrLf & vbCrLf
+            XMLFile &= vbTab & "<Language Name=" & QStr(LanguageName) & " >" & vbCrLf
+            XMLFile &= vbTab & vbTab & "<Lexer LexerName=" & QStr(LanguageName) & "/>" & vbCrLf
+            XMLFile &= vbTab & "</Language>" & vbCrLf & vbCrLf
         Next
-        XLMFile &= "</ScintillaNET>"
-        My.Computer.FileSystem.WriteAllText(FileName, XLMFile, False, System.Text.Encoding.UTF8)
+        XMLFile &= "</ScintillaNET>"
+        My.Computer.FileSystem.WriteAllText(FileName, XMLFile, False, System.Text.Encoding.UTF8)
         ' The combo's language is reapplied after the export.
         SetLanguage()
 
@@ -547,7 +547,7 @@ Public Class Form1
         Dim FileName, StyleStr As String
         '===== For ALL of the Languages and lexers eget this data =========================================================
         Dim NameList As String()
-        Dim LanguageName, XLMFile As String
+        Dim LanguageName, XMLFile As String
 
         Command1 = "start_h1"                       ' Command 1 collects the style names already found
 
@@ -556,16 +556,16 @@ Public Class Form1
         FileName = WorkDir & "XML\"
         If Dir(FileName & "*.*") = "" Then FileName = WorkDir ' Checking for an XML sub-directory
         FileName = FileName & "DefaultStyles-All.xml"
-        XLMFile = "<?xml version=" & QStr("1.0") & " encoding=" & QStr("utf-8") & "?>" & vbCrLf
-        XLMFile &= "<!-- These are all of the styles from ScintillaNet. -->" & vbCrLf
-        XLMFile &= "<!-- The first occurence of each style in Language order is used. -->" & vbCrLf
-        XLMFile &= "<!-- The ones with a dot '.' in the name because are skipped because they are inherited. -->" & vbCrLf
-        XLMFile &= "<!-- ALL attributes (except font name, size and chr set) have been filled in. -->" & vbCrLf
-        XLMFile &= "<!-- ScintillaNet Sandbox by: Pat Author, www.author.example -->" & vbCrLf
-        XLMFile &= "<ScintillaNET>" & vbCrLf
-        XLMFile &= vbTab & "<Language Name=" & QStr("default") & " >" & vbCrLf
-        XLMFile &= vbTab & vbTab & "<Styles>" & vbCrLf
-        My.Computer.FileSystem.WriteAllText(FileName, XLMFile, False, System.Text.Encoding.UTF8)
+        XMLFile = "<?xml version=" & QStr("1.0") & " encoding=" & QStr("utf-8") & "?>" & vbCrLf
+        XMLFile &= "<!-- These are all of the styles from ScintillaNet. -->" & vbCrLf
+        XMLFile &= "<!-- The first occurence of each style in Language order is used. -->" & vbCrLf
+        XMLFile &= "<!-- The ones with a dot '.' in the name because are skipped because they are inherited. -->" & vbCrLf
+        XMLFile &= "<!-- ALL attributes (except font name, size and chr set) have been filled in. -->" & vbCrLf
+        XMLFile &= "<!-- ScintillaNet Sandbox by: Pat Author, www.author.example -->" & vbCrLf
+        XMLFile &= "<ScintillaNET>" & vbCrLf
+        XMLFile &= vbTab & "<Language Name=" & QStr("default") & " >" & vbCrLf
+        XMLFile &= vbTab & vbTab & "<Styles>" & vbCrLf
+        My.Computer.FileSystem.WriteAllText(FileName, XMLFile, False, System.Text.Encoding.UTF8)
         '-- Go throug the list of lexers 
         NameList = System.Enum.GetNames(GetType(Lexer))
         System.Array.Sort(NameList)
@@ -581,7 +581,7 @@ Public Class Form1
                     ' order that uses a style name supplies its line.
                     If InStr(Command1 & ", ", ", " & StyleStr & ", ") = 0 Then   ' is it not in our already found style names (whole names only).
                         Command1 &= ", " & StyleStr
-                        My.Computer.FileSystem.WriteAllText(FileName, vbTab & vbTab & vbTab & CreatStyleLine(i) & vbCrLf, True, System.Text.Encoding.UTF8)
+                        My.Computer.FileSystem.WriteAllText(FileName, vbTab & vbTab & vbTab & CreateStyleLine(i) & vbCrLf, True, System.Text.Encoding.UTF8)
                     Else
                         '------------------------------------------------------------------------------------------------------------------
                         '  Duplicates 1) Some styles are the same because they are inherited.  However
@@ -598,10 +598,10 @@ Public Class Form1
             Next
         Next
         '======= End all Lexers ========================================================================================
-        XLMFile = vbTab & vbTab & "</Styles>" & vbCrLf
-        XLMFile &= vbTab & "</Language>" & vbCrLf
-        XLMFile &= "</ScintillaNET>" & vbCrLf
-        My.Computer.FileSystem.WriteAllText(FileName, XLMFile, True, System.Text.Encoding.UTF8)
+        XMLFile = vbTab & vbTab & "</Styles>" & vbCrLf
+        XMLFile &= vbTab & "</Language>" & vbCrLf
+        XMLFile &= "</ScintillaNET>" & vbCrLf
+        My.Computer.FileSystem.WriteAllText(FileName, XMLFile, True, System.Text.Encoding.UTF8)
         SetLanguage()
     End Sub
 
@@ -609,7 +609,7 @@ Public Class Form1
     ''' J is a position in StyleNameMap, not a style number; the style number is the map value at
     ''' that position. Font name, size and character set are not written.
     ''' </summary>
-    Private Function CreatStyleLine(ByVal J As Integer, Optional ByRef TabStr As String = "") As String
+    Private Function CreateStyleLine(ByVal J As Integer, Optional ByRef TabStr As String = "") As String
 
         ' ---------------------------------------------------------------------------
         '    This function should specify ALL of the attributes of a style.
@@ -691,17 +691,17 @@ Public Class Form1
         ' Only the lexer changes; the language configuration and its keyword lists stay as they
         ' were.
         Scintilla1.Lexing.LexerName = "SQL"
-        UpdateLaguage()
+        UpdateLanguage()
     End Sub
 
     Private Sub Button10_Click(sender As System.Object, e As System.EventArgs) Handles Button10.Click
         Scintilla1.Lexing.LexerName = "MSSQL"
-        UpdateLaguage()
+        UpdateLanguage()
     End Sub
 
     Private Sub Button12_Click(sender As System.Object, e As System.EventArgs) Handles Button12.Click
         Scintilla1.Lexing.LexerName = "Progress"
-        UpdateLaguage()
+        UpdateLanguage()
     End Sub
 
     Private Sub Button11_Click(sender As System.Object, e As System.EventArgs) Handles Button11.Click
