@@ -142,35 +142,35 @@ Public Class Form1
     End Sub
 
     Private Sub Button8_Click(sender As System.Object, e As System.EventArgs) Handles Button8.Click
-        Dim SQliteFN, SQliteFile As String
+        Dim FileName, XMLFile As String
         Dim i, StyleCount As Integer
         Dim LexerName, Columns, StyleNameMemo As String
 
         ' Dir with "*.*" lists files only, so an XML subfolder holding no files is treated as
         ' absent and the file goes into WorkDir.
-        SQliteFN = WorkDir & "XML\" : If Dir(SQliteFN & "*.*") = "" Then SQliteFN = WorkDir
+        FileName = WorkDir & "XML\" : If Dir(FileName & "*.*") = "" Then FileName = WorkDir
         LexerName = Scintilla1.Lexing.LexerName
         ' The name is "<LexerName>(<native lexer number>)-styles.xml", so each lexer gets its own
         ' file and a second export of the same lexer overwrites it.
-        SQliteFN &= LexerName & "(" & Scintilla1.NativeInterface.GetLexer().ToString() & ")-styles.xml"
+        FileName &= LexerName & "(" & Scintilla1.NativeInterface.GetLexer().ToString() & ")-styles.xml"
 
         ' -------------------------------------------------------------------------- 
         '  Set up the XML file and first few lines 
         ' -------------------------------------------------------------------------- 
-        SQliteFile = "<?xml version=" & QStr("1.0") & " encoding=" & QStr("utf-8") & "?>" & vbCrLf
-        SQliteFile &= "<!-- These are all of the styles ScintillaNet Lexer:" & QStr(LexerName) & " -->" & vbCrLf
-        SQliteFile &= "<!-- The Scintilla.dll uses a Lexer number:" & QStr(Scintilla1.NativeInterface.GetLexer().ToString()) & " -->" & vbCrLf
-        SQliteFile &= "<!-- The same Scintilla.dll internal lexer may be used for several ScintillaNet languages. -->" & vbCrLf
-        SQliteFile &= "<!-- The styles with a dot '.' in the name are skipped because they are inherited. -->" & vbCrLf
-        SQliteFile &= "<!-- ALL attributes (except font name, size and chr set) have been filled in. -->" & vbCrLf
-        SQliteFile &= "<!-- ScintillaNet Sandbox by: Pat Author, www.author.example -->" & vbCrLf
-        SQliteFile &= "<ScintillaNET>" & vbCrLf
-        SQliteFile &= vbTab & "<Language Name=" & QStr(LexerName) & " >" & vbCrLf
-        SQliteFile &= vbTab & vbTab & "<Styles>" & vbCrLf
+        XMLFile = "<?xml version=" & QStr("1.0") & " encoding=" & QStr("utf-8") & "?>" & vbCrLf
+        XMLFile &= "<!-- These are all of the styles ScintillaNet Lexer:" & QStr(LexerName) & " -->" & vbCrLf
+        XMLFile &= "<!-- The Scintilla.dll uses a Lexer number:" & QStr(Scintilla1.NativeInterface.GetLexer().ToString()) & " -->" & vbCrLf
+        XMLFile &= "<!-- The same Scintilla.dll internal lexer may be used for several ScintillaNet languages. -->" & vbCrLf
+        XMLFile &= "<!-- The styles with a dot '.' in the name are skipped because they are inherited. -->" & vbCrLf
+        XMLFile &= "<!-- ALL attributes (except font name, size and chr set) have been filled in. -->" & vbCrLf
+        XMLFile &= "<!-- ScintillaNet Sandbox by: Pat Author, www.author.example -->" & vbCrLf
+        XMLFile &= "<ScintillaNET>" & vbCrLf
+        XMLFile &= vbTab & "<Language Name=" & QStr(LexerName) & " >" & vbCrLf
+        XMLFile &= vbTab & vbTab & "<Styles>" & vbCrLf
         ' The file is built in three writes. This one overwrites with the header and open tags,
         ' each style line is appended, and the closing tags are appended last, so a failure in
         ' between leaves the file without its closing tags.
-        My.Computer.FileSystem.WriteAllText(SQliteFN, SQliteFile, False, System.Text.Encoding.UTF8)
+        My.Computer.FileSystem.WriteAllText(FileName, XMLFile, False, System.Text.Encoding.UTF8)
         ' This is the tab-separated header for the clipboard copy. Its columns follow the order of
         ' the TabStr row built in CreateStyleLine.
         StyleNameMemo = LexerName & vbCrLf & "Style No" & vbTab & "Style Name" & vbTab & "Note" & vbTab & "Sample" & vbTab & "BackGround" & vbTab _
@@ -186,16 +186,16 @@ Public Class Form1
                 ' Columns is cleared and passed ByRef as TabStr, and CreateStyleLine fills it with
                 ' the tab-separated row for the clipboard table.
                 Columns = ""
-                My.Computer.FileSystem.WriteAllText(SQliteFN, vbTab & vbTab & vbTab & CreateStyleLine(i, Columns) & vbCrLf, True, System.Text.Encoding.UTF8)
+                My.Computer.FileSystem.WriteAllText(FileName, vbTab & vbTab & vbTab & CreateStyleLine(i, Columns) & vbCrLf, True, System.Text.Encoding.UTF8)
                 StyleNameMemo &= Columns & vbCrLf
             End If
         Next i
         My.Computer.Clipboard.SetText(StyleNameMemo)
 
-        SQliteFile = vbTab & vbTab & "</Styles>" & vbCrLf
-        SQliteFile &= vbTab & "</Language>" & vbCrLf
-        SQliteFile &= "</ScintillaNET>" & vbCrLf
-        My.Computer.FileSystem.WriteAllText(SQliteFN, SQliteFile, True, System.Text.Encoding.UTF8)
+        XMLFile = vbTab & vbTab & "</Styles>" & vbCrLf
+        XMLFile &= vbTab & "</Language>" & vbCrLf
+        XMLFile &= "</ScintillaNET>" & vbCrLf
+        My.Computer.FileSystem.WriteAllText(FileName, XMLFile, True, System.Text.Encoding.UTF8)
     End Sub
 
     Private Sub Form1_Resize(sender As Object, e As System.EventArgs) Handles MyBase.Resize
@@ -543,13 +543,13 @@ Public Class Form1
 
     Private Sub WriteAllStyles()
         Dim i, StyleCount As Integer
-        Dim Command1 As String
+        Dim StyleNamesFound As String
         Dim FileName, StyleStr As String
         '===== For ALL of the Languages and lexers eget this data =========================================================
         Dim NameList As String()
         Dim LanguageName, XMLFile As String
 
-        Command1 = "start_h1"                       ' Command 1 collects the style names already found
+        StyleNamesFound = "start_h1"                ' Collects the style names already found
 
 
         '-- Create the default styles file --------
@@ -577,10 +577,10 @@ Public Class Form1
             For i = 0 To StyleCount - 1
                 StyleStr = Scintilla1.Lexing.StyleNameMap.Keys(i)
                 If InStr(StyleStr, ".") = 0 Then
-                    ' Command1 collects the names already written, so the first lexer in sorted
+                    ' StyleNamesFound collects the names already written, so the first lexer in sorted
                     ' order that uses a style name supplies its line.
-                    If InStr(Command1 & ", ", ", " & StyleStr & ", ") = 0 Then   ' is it not in our already found style names (whole names only).
-                        Command1 &= ", " & StyleStr
+                    If InStr(StyleNamesFound & ", ", ", " & StyleStr & ", ") = 0 Then   ' is it not in our already found style names (whole names only).
+                        StyleNamesFound &= ", " & StyleStr
                         My.Computer.FileSystem.WriteAllText(FileName, vbTab & vbTab & vbTab & CreateStyleLine(i) & vbCrLf, True, System.Text.Encoding.UTF8)
                     Else
                         '------------------------------------------------------------------------------------------------------------------
