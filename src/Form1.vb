@@ -713,7 +713,7 @@ Public Class Form1
         Static WorkColor As Color = Color.White
         Static WorkFontName As String = FnameDefault
         Static CurLex As String = ""
-        Static KeyColor() As Integer
+        Static KeyStyle() As Integer
         Static KeyName() As String
 
         If ListView1.Visible = True Then ShowStyles() ' Close up the list view
@@ -724,21 +724,21 @@ Public Class Form1
             CurLex = Scintilla1.Lexing.LexerName   ' Current Lexer may have changed
             TextBox1.Text = ""
             KeyIndex = Scintilla1.Lexing.StyleNameMap.Count
-            ReDim KeyColor(KeyIndex - 1)
+            ReDim KeyStyle(KeyIndex - 1)
             ReDim KeyName(KeyIndex - 1)
             ' KeyIndex serves first as the array size and then as the fill counter. After the loop
             ' it equals the map count, so the step below wraps it to 0 and the first click of a
             ' new cycle highlights the first map entry.
             KeyIndex = 0
             For Each Ckey In Scintilla1.Lexing.StyleNameMap
-                KeyColor(KeyIndex) = Ckey.Value
+                KeyStyle(KeyIndex) = Ckey.Value
                 KeyName(KeyIndex) = Ckey.Key
                 ' A style still showing "Arial Black" is taken as the highlight left from an
                 ' earlier cycle and gets the saved font and back color back. This also applies to
                 ' a style whose own font is Arial Black.
-                If Scintilla1.Styles(KeyColor(KeyIndex)).FontName = "Arial Black" Then
-                    Scintilla1.Styles(KeyColor(KeyIndex)).FontName = WorkFontName
-                    Scintilla1.Styles(KeyColor(KeyIndex)).BackColor = WorkColor
+                If Scintilla1.Styles(KeyStyle(KeyIndex)).FontName = "Arial Black" Then
+                    Scintilla1.Styles(KeyStyle(KeyIndex)).FontName = WorkFontName
+                    Scintilla1.Styles(KeyStyle(KeyIndex)).BackColor = WorkColor
                 End If
                 KeyIndex += 1
             Next
@@ -753,7 +753,7 @@ Public Class Form1
         End If
         KeyIndex = KeyIndex + 1
         If KeyIndex >= Scintilla1.Lexing.StyleNameMap.Count Then KeyIndex = 0
-        StyleNo = KeyColor(KeyIndex)
+        StyleNo = KeyStyle(KeyIndex)
         ' The style's font and back color are saved before the highlight overwrites them, and the
         ' next click restores them.
         WorkColor = Scintilla1.Styles(StyleNo).BackColor
